@@ -36,8 +36,7 @@ Public Class Form1
         End If
         Try
             '实例化WshShell类  
-            Dim WshShellType As Type = Type.GetTypeFromCLSID(New Guid("F935DC22-1CF0-11D0-ADB9-00C04FD58A0B"))
-            Dim WshShellInstance As Object = Activator.CreateInstance(WshShellType)
+            Dim WshShellInstance As Object = CreateObject("WScript.Shell")
             Dim WshShell = DirectCast(WshShellInstance, IWshRuntimeLibrary.IWshShell_Class)
             '用CreateShortcut方法获取Shortcut实例  
             Dim myShortcut As IWshRuntimeLibrary.IWshShortcut = DirectCast(WshShell.CreateShortcut(LnkFilePath), IWshRuntimeLibrary.IWshShortcut)
@@ -378,7 +377,7 @@ Public Class Form1
 
                     ' Any line that contains installDir as a substring is removed, including
                     ' longer paths that start with it.
-                    Dim resultList As List(Of String) = fileList.Where(Function(line) Not line.Contains(installDir)).ToList()
+                    Dim resultList As List(Of String) = fileList.Where(Function(line) Not line.Contains(Application.StartupPath)).ToList()
 
 
                     File.WriteAllLines(bat(i), resultList)
