@@ -177,7 +177,7 @@ Public Class Form1
                                 End If
 
                                 If My.Computer.FileSystem.FileExists(tempp) = False Then
-                                    tempp = Replace(tempp, "\Program Files", "\Program Files(x86)")
+                                    tempp = Replace(tempp, "\Program Files", "\Program Files (x86)")
                                 End If
 
                                 If My.Computer.FileSystem.FileExists(temp) = False Then
@@ -185,7 +185,7 @@ Public Class Form1
                                 End If
 
                                 If My.Computer.FileSystem.FileExists(temp) = False Then
-                                    temp = Replace(temp, "\Program Files", "\Program Files(x86)")
+                                    temp = Replace(temp, "\Program Files", "\Program Files (x86)")
                                 End If
 
 
@@ -291,8 +291,7 @@ Public Class Form1
                         Dim str As String
                         Dim lineText As String
                         str = ""
-                        ' The file is read with the system ANSI encoding but written back as
-                        ' UTF-8.
+                        ' The file is read and written back with the system ANSI encoding.
                         Dim sr As StreamReader = New StreamReader(bat(i), System.Text.Encoding.Default)
                         While sr.EndOfStream <> True
 
@@ -307,11 +306,15 @@ Public Class Form1
                         sr.Close()
                         str = str & installDir & vbCrLf
 
-                        Dim sw As StreamWriter = New StreamWriter(bat(i), False, System.Text.Encoding.UTF8)
+                        Dim sw As StreamWriter = New StreamWriter(bat(i), False, System.Text.Encoding.Default)
                         ' WriteLine adds one more line break after the trailing vbCrLf. The blank
                         ' line this leaves is dropped on the next install.
                         sw.WriteLine(str)
                         sw.Close()
+                        If Err.Number <> 0 Then
+                            MsgBox("安装失败，无法写入" & bat(i), MsgBoxStyle.Critical, "安装提示")
+                            Exit Sub
+                        End If
 
                     End If
                 Next
@@ -373,14 +376,18 @@ Public Class Form1
                 If Me.CheckedListBox1.GetItemChecked(i) Then
 
 
-                    Dim fileList As List(Of String) = File.ReadAllLines(bat(i)).ToList()
+                    Dim fileList As List(Of String) = File.ReadAllLines(bat(i), System.Text.Encoding.Default).ToList()
 
                     ' Any line that contains installDir as a substring is removed, including
                     ' longer paths that start with it.
                     Dim resultList As List(Of String) = fileList.Where(Function(line) Not line.Contains(Application.StartupPath)).ToList()
 
 
-                    File.WriteAllLines(bat(i), resultList)
+                    File.WriteAllLines(bat(i), resultList, System.Text.Encoding.Default)
+                    If Err.Number <> 0 Then
+                        MsgBox("卸载失败，无法写入" & bat(i), MsgBoxStyle.Critical, "卸载提示")
+                        Exit Sub
+                    End If
 
                 End If
             Next
@@ -491,7 +498,7 @@ Public Class Form1
                         End If
 
                         If My.Computer.FileSystem.FileExists(tempp) = False Then
-                            tempp = Replace(tempp, "\Program Files", "\Program Files(x86)")
+                            tempp = Replace(tempp, "\Program Files", "\Program Files (x86)")
                         End If
 
                         If My.Computer.FileSystem.FileExists(temp) = False Then
@@ -499,7 +506,7 @@ Public Class Form1
                         End If
 
                         If My.Computer.FileSystem.FileExists(temp) = False Then
-                            temp = Replace(temp, "\Program Files", "\Program Files(x86)")
+                            temp = Replace(temp, "\Program Files", "\Program Files (x86)")
                         End If
 
 

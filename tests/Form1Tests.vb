@@ -180,6 +180,25 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub WhenCustomDirsCannotBeWrittenInstallAndUninstallSaySoAndStop()
+        Dim dat = MakeInstall("NX12", "12.0.2.9", "NXBIN", "ugii/menus", installDir)
+        MakeShortcut(Path.Combine(desktop, "NX 12.lnk"), "NX12", "NXBIN")
+        Dim form = Shown()
+        DirectCast(form.Controls("RadioButton1"), RadioButton).PerformClick()
+        ' Held open here, the file cannot be written (Mono empties it first, so its lines go unchecked).
+        Using inUse As New FileStream(dat, FileMode.Open, FileAccess.Read, FileShare.Read)
+            Assert.Equal("安装提示", ClickAndCloseMessage(form, "Button1"))
+            Assert.False(File.Exists(programShortcut))
+            File.WriteAllText(programShortcut, "")
+            Assert.Equal("卸载提示", ClickAndCloseMessage(form, "Button2"))
+        End Using
+        Assert.Empty(Registered(0))
+        Assert.True(File.Exists(programShortcut))
+        Assert.True(form.Visible)
+        form.Close()
+    End Sub
+
+    <Fact>
     Public Sub WithNoInstallFoundInstallAndUninstallOnlySaySo()
         File.WriteAllText(programShortcut, "")
         Dim form = Shown()
