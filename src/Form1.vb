@@ -6,7 +6,7 @@ Imports System.IO
 ''' and list item j always refers to slot j.
 ''' </summary>
 Public Class Form1
-    Dim HY As String
+    Dim startupDir As String
     ''' <summary>
     ''' Path of each detected custom_dirs.dat. Slots run from 0 to 99, so n must stay below 100.
     ''' </summary>
@@ -27,11 +27,11 @@ Public Class Form1
     '获取lnk文件属性信息 
     Public Function GetLnkFileInfo(ByVal LnkFilePath As String) As String
         '后缀名判断,只允许lnk文件通过  
-        Dim Length As Integer = LnkFilePath.LastIndexOf(".")
+        Dim dotIndex As Integer = LnkFilePath.LastIndexOf(".")
         ' With no ".", LastIndexOf gives -1 and the whole path is compared, so such paths return
         ' "".
-        Dim s2 As String = LnkFilePath.Substring(Length + 1)
-        If s2.ToLower() <> "lnk" Then
+        Dim extension As String = LnkFilePath.Substring(dotIndex + 1)
+        If extension.ToLower() <> "lnk" Then
             Return ""
         End If
         Try
@@ -118,8 +118,8 @@ Public Class Form1
         n = 0
 
         '检测UG版本
-        HY = Application.StartupPath
-        ml(0) = HY
+        startupDir = Application.StartupPath
+        ml(0) = startupDir
         ml(1) = Environment.GetFolderPath(Environment.SpecialFolder.Desktop)
         ml(2) = Environment.GetFolderPath(Environment.SpecialFolder.CommonStartMenu)
         ml(3) = Environment.GetFolderPath(Environment.SpecialFolder.CommonPrograms)
