@@ -323,7 +323,6 @@ Public Class Form1
                 Dim a As Object
                 Dim dll1, dll2, dll3, dll4 As String
                 Dim sx As String
-                Dim x1, x2 As Long
                 Dim dz As String
                 dz = ws.ExpandEnvironmentStrings("%windir%")
                 dll1 = installDir + "\bin\liblppdf32.dll"
@@ -333,10 +332,10 @@ Public Class Form1
 
                 ' /s suppresses dialogs, the SysWOW64 regsvr32 handles the 32-bit libraries and
                 ' System32 the 64-bit one. Shell does not wait, and the results are not checked.
-                x1 = Shell(dz + "\SysWOW64\regsvr32 /s " & Chr(34) & dll1 & Chr(34), 0, 0)
-                x2 = Shell(dz + "\System32\regsvr32 /s " & Chr(34) & dll2 & Chr(34), 0, 0)
-                x1 = Shell(dz + "\SysWOW64\regsvr32 /s " & Chr(34) & dll3 & Chr(34), 0, 0)
-                x1 = Shell(dz + "\SysWOW64\regsvr32 /s " & Chr(34) & dll4 & Chr(34), 0, 0)
+                Shell(dz + "\SysWOW64\regsvr32 /s " & Chr(34) & dll1 & Chr(34), AppWinStyle.Hide, False)
+                Shell(dz + "\System32\regsvr32 /s " & Chr(34) & dll2 & Chr(34), AppWinStyle.Hide, False)
+                Shell(dz + "\SysWOW64\regsvr32 /s " & Chr(34) & dll3 & Chr(34), AppWinStyle.Hide, False)
+                Shell(dz + "\SysWOW64\regsvr32 /s " & Chr(34) & dll4 & Chr(34), AppWinStyle.Hide, False)
 
                 sx = ws.SpecialFolders("Desktop") & "\LP Print.lnk"
 
@@ -395,7 +394,6 @@ Public Class Form1
             ws = CreateObject("WScript.Shell")
             Dim dll1, dll2, dll3, dll4 As String
             Dim sx As String
-            Dim x2 As Long
             Dim dz As String
             dz = ws.ExpandEnvironmentStrings("%windir%")
             dll1 = installDir + "\bin\liblppdf32.dll"
@@ -404,10 +402,10 @@ Public Class Form1
             dll4 = installDir + "\bin\liblpstl.dll"
 
             ' Mirrors the install calls with /u, using the same regsvr32 for each library.
-            x2 = Shell(dz + "\SysWOW64\regsvr32 /u /s " & Chr(34) & dll1 & Chr(34), 0, 0)
-            x2 = Shell(dz + "\System32\regsvr32 /u /s " & Chr(34) & dll2 & Chr(34), 0, 0)
-            x2 = Shell(dz + "\SysWOW64\regsvr32 /u /s " & Chr(34) & dll3 & Chr(34), 0, 0)
-            x2 = Shell(dz + "\SysWOW64\regsvr32 /u /s " & Chr(34) & dll4 & Chr(34), 0, 0)
+            Shell(dz + "\SysWOW64\regsvr32 /u /s " & Chr(34) & dll1 & Chr(34), AppWinStyle.Hide, False)
+            Shell(dz + "\System32\regsvr32 /u /s " & Chr(34) & dll2 & Chr(34), AppWinStyle.Hide, False)
+            Shell(dz + "\SysWOW64\regsvr32 /u /s " & Chr(34) & dll3 & Chr(34), AppWinStyle.Hide, False)
+            Shell(dz + "\SysWOW64\regsvr32 /u /s " & Chr(34) & dll4 & Chr(34), AppWinStyle.Hide, False)
             sx = ws.SpecialFolders("Desktop") & "\LP Print.lnk"
             If Dir(sx) <> "" Then
                 Kill(sx)
