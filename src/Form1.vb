@@ -320,7 +320,7 @@ Public Class Form1
                 Next
                 Dim ws As Object
                 ws = CreateObject("WScript.Shell")
-                Dim a As Object
+                Dim shortcut As Object
                 Dim dll1, dll2, dll3, dll4 As String
                 Dim sx As String
                 Dim dz As String
@@ -340,17 +340,14 @@ Public Class Form1
                 sx = ws.SpecialFolders("Desktop") & "\LP Print.lnk"
 
                 ' Saving to the same desktop path replaces any earlier shortcut.
-                a = ws.CreateShortcut(sx)
-                Dim b As Object
-                b = a
-                b.TargetPath = installDir + "\lp_print.exe"
+                shortcut = ws.CreateShortcut(sx)
+                shortcut.TargetPath = installDir + "\lp_print.exe"
 
-                b.WorkingDirectory = installDir & "\bin"
-                b.IconLocation = installDir & "\lp_print.exe, 0"
-                b.Description = "启动LP批量打印工具"
-                b.Save()
-                b = Nothing
-                a = Nothing
+                shortcut.WorkingDirectory = installDir & "\bin"
+                shortcut.IconLocation = installDir & "\lp_print.exe, 0"
+                shortcut.Description = "启动LP批量打印工具"
+                shortcut.Save()
+                shortcut = Nothing
                 ws = Nothing
                 MsgBox("安装完毕，欢迎使用LP模具设计插件", MsgBoxStyle.Question, "安装提示")
                 Application.Exit()
