@@ -36,8 +36,7 @@ Public Class Form1
         End If
         Try
             '实例化WshShell类  
-            Dim WshShellInstance As Object = CreateObject("WScript.Shell")
-            Dim WshShell = DirectCast(WshShellInstance, IWshRuntimeLibrary.IWshShell_Class)
+            Dim WshShell = DirectCast(CreateObject("WScript.Shell"), IWshRuntimeLibrary.IWshShell_Class)
             '用CreateShortcut方法获取Shortcut实例  
             Dim myShortcut As IWshRuntimeLibrary.IWshShortcut = DirectCast(WshShell.CreateShortcut(LnkFilePath), IWshRuntimeLibrary.IWshShortcut)
             WshShell = Nothing
