@@ -147,8 +147,8 @@ Public Class Form1
         n = 0
         ' i is now one past the last filled slot of ml.
         For dirIndex As Long = 0 To i - 1
-            Dim filename() As String = Directory.GetFiles(ml(dirIndex))
-            For Each lnk As String In filename
+            Dim files() As String = Directory.GetFiles(ml(dirIndex))
+            For Each lnk As String In files
                 Dim len = lnk.Length
                 If len > 4 Then
                     ' The suffix test is case-sensitive, so ".LNK" files are skipped.
